@@ -273,7 +273,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
         txtMrpValue.Style.Add("background-color", "rgba(252, 234, 187, 0.93);")
         txtParamQty.Style.Add("background-color", "rgba(252, 234, 187, 0.93);")
     End Sub
-    Sub EnabledValues()
+    Sub EnabledValues() Handles btnEnableControls.ServerClick
         cmbPurType.Enabled = True
         txtPurRate.Disabled = False
         cmbMrpType.Enabled = True
@@ -836,6 +836,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                 sBuild.AppendLine("</table>")
                 divNilStock.InnerHtml = sBuild.ToString
             Else
+                divNilStock.InnerHtml = ""
                 _genFun.RunScript(Me, "ShowError('Warning','No Data Found')", True)
             End If
 

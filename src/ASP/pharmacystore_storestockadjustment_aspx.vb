@@ -12,6 +12,7 @@ Namespace ASP
     ''' </summary>
     Public Class pharmacystore_storestockadjustment_aspx
         Inherits Global.PharmacyStore_StoreStockAdjustment
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These are shared across all requests in the application domain. The first instance fills
@@ -2212,7 +2213,7 @@ Namespace ASP
             ' content, not earlier in the page tree build.
             panel.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control11))
             panel.ID = "UpdatePanel1"
-            CType(panel, IAttributeAccessor).SetAttribute("style", "width:100%;height:100%;")
+            TryCast(CObj(panel), IAttributeAccessor)?.SetAttribute("style", "width:100%;height:100%;")
             __BuildControl__control80(panel.Triggers)
             Return panel
         End Function
