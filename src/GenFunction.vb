@@ -21,10 +21,11 @@ Public Class GenFunction
     ''' runs once the page's controls are there; any other runs as soon as it arrives.
     ''' </summary>
     Public Sub RunScript(ByVal page As Page, ByVal script As String, ByVal isStartup As Boolean)
+        ' Mono writes a full page's scripts back to back: the line break ends each statement.
         If isStartup Then
-            ScriptManager.RegisterStartupScript(page, page.GetType(), script, script, True)
+            ScriptManager.RegisterStartupScript(page, page.GetType(), script, script & vbCrLf, True)
         Else
-            ScriptManager.RegisterClientScriptBlock(page, page.GetType(), script, script, True)
+            ScriptManager.RegisterClientScriptBlock(page, page.GetType(), script, script & vbCrLf, True)
         End If
     End Sub
 

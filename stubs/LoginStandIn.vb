@@ -15,7 +15,7 @@ Public Class LoginStandIn
     End Property
 
     Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-        Dim returnUrl As String = Convert.ToString(context.Request.QueryString("ReturnUrl"))
+        Dim returnUrl As String = If(context.Request.QueryString("ReturnUrl"), "")
         If Not returnUrl.StartsWith("/") Then
             returnUrl = "~/PharmacyStore/StoreStockAdjustment.aspx"
         End If
