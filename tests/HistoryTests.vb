@@ -14,11 +14,11 @@ Public Class HistoryTests
         Return value.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
     End Function
 
-    ''' <summary>Shows the history from one day to another, of the item when one is given.</summary>
-    Private Function ShowHistory(ByVal fromDate As DateTime, ByVal toDate As DateTime, Optional ByVal itemCode As String = "") As PageClient
+    ''' <summary>Shows a store's history from one day to another, of the item when one is given.</summary>
+    Private Function ShowHistory(ByVal fromDate As DateTime, ByVal toDate As DateTime, Optional ByVal itemCode As String = "", Optional ByVal store As String = "ST01") As PageClient
         _site.SetStockAdjustmentParam("N")
         Dim page As New PageClient(_site.BaseUrl)
-        page.SignIn()
+        page.SignIn(store)
         page.Post("btnSearchHistory", New Dictionary(Of String, String) From {{"txtFrmDate", Day(fromDate)}, {"txtToDate", Day(toDate)}, {"hidItemCode", itemCode}, {"txtItemDesc", itemCode}})
         Return page
     End Function
@@ -42,6 +42,7 @@ Public Class HistoryTests
         Dim page As PageClient = ShowHistory(yesterday, yesterday)
         Assert.Contains("Count correction", page.Html)
         Assert.DoesNotContain("id=""divNoContent""", page.Html)
+        Assert.DoesNotContain("Count correction", ShowHistory(yesterday, yesterday, store:="ST02").Html)
 
         Dim lastMonth As New DateTime(DateTime.Today.Year, DateTime.Today.Month, 1)
         page = ShowHistory(lastMonth.AddMonths(-1), DateTime.Today, "IT002")
