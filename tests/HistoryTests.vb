@@ -25,11 +25,7 @@ Public Class HistoryTests
 
     ''' <summary>A Paracetamol excess of 4 on batch PCM2401 saved today; its number.</summary>
     Private Function SaveExcess(ByVal page As PageClient) As String
-        page.Post("btnSearch", New Dictionary(Of String, String) From {{"hidItemCode", "IT001"}})
-        Dim form As Dictionary(Of String, String) = PageClient.TakeBatch(page.BatchRows().Single(Function(r) r("batchNo") = "PCM2401"))
-        form("hidItemCode") = "IT001"
-        form("txtItemDesc") = "Paracetamol 500mg Tab"
-        form("hdnIsBatchRqd") = "Y"
+        Dim form As Dictionary(Of String, String) = page.PickBatch("IT001", "PCM2401")
         form("txtQty") = "4"
         form("txtDescription") = "To cancel"
         page.Click("btnSave", form)

@@ -98,9 +98,15 @@ Public Class PageClient
         Return rows
     End Function
 
-    ''' <summary>What the page's SetBatchItems puts into the form from a row of the batch list.</summary>
-    Public Shared Function TakeBatch(ByVal row As Dictionary(Of String, String)) As Dictionary(Of String, String)
+    ''' <summary>
+    ''' Lists the item's batches (btnSearch) and gives what the page's script then puts into the form: the
+    ''' picked item, and from the batch's row what SetBatchItems sets.
+    ''' </summary>
+    Public Function PickBatch(ByVal itemCode As String, ByVal batch As String) As Dictionary(Of String, String)
+        Post("btnSearch", New Dictionary(Of String, String) From {{"hidItemCode", itemCode}, {"txtItemDesc", itemCode}})
+        Dim row As Dictionary(Of String, String) = BatchRows().Single(Function(r) r("batchNo") = batch)
         Return New Dictionary(Of String, String) From {
+            {"hidItemCode", itemCode}, {"txtItemDesc", itemCode}, {"hdnIsBatchRqd", row("isBatchRqd")},
             {"txtBatchName", row("batchNo")}, {"hidBatchCode", row("batchNo")}, {"txtExpDate", row("expiry")},
             {"txtSupplier", row("data-supplier")}, {"hidSupplier", row("data-sucode")}, {"txtTax", row("data-taxdesc")}, {"hdnTaxCode", row("data-txcode")},
             {"hdnQoh", row("data-qty")}, {"hdnPack", row("data-itnbox")}, {"hdnStrip", row("data-itnstrip")},

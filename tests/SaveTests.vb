@@ -9,14 +9,10 @@ Public Class SaveTests
         _site = site
     End Sub
 
-    ''' <summary>Signs in, lists the item's batches and takes one into the form, as the user does.</summary>
+    ''' <summary>Signs in and takes a batch of the item into the form, as the user does.</summary>
     Private Function PickBatch(ByVal page As PageClient, ByVal itemCode As String, ByVal batch As String) As Dictionary(Of String, String)
         page.SignIn()
-        page.Post("btnSearch", New Dictionary(Of String, String) From {{"hidItemCode", itemCode}, {"txtItemDesc", itemCode}})
-        Dim form As Dictionary(Of String, String) = PageClient.TakeBatch(page.BatchRows().Single(Function(r) r("batchNo") = batch))
-        form("hidItemCode") = itemCode
-        form("txtItemDesc") = itemCode
-        form("hdnIsBatchRqd") = "Y"
+        Dim form As Dictionary(Of String, String) = page.PickBatch(itemCode, batch)
         form("txtDescription") = "Test adjustment"
         Return form
     End Function
@@ -52,7 +48,6 @@ Public Class SaveTests
         Dim page As New PageClient(_site.BaseUrl)
         Dim before As Double = _site.Stock("IT003", "G1003", "G")
         Dim form As Dictionary(Of String, String) = PickBatch(page, "IT003", "")
-        form("hdnIsBatchRqd") = "N"
         form("txtPhysicalStock") = CStr(before - 4)
         form("txtParamQty") = "4"
         page.Click("btnSave", form)
@@ -60,7 +55,6 @@ Public Class SaveTests
         Assert.Equal("S|4|" & (before - 4), _site.Scalar("SELECT ITC_TYPE || '|' || ITN_QTY || '|' || STN_PHYSICAL_STOCK FROM STOCK_ADJUSTMENT ORDER BY ST_SLNO DESC LIMIT 1"))
 
         form = PickBatch(page, "IT003", "")
-        form("hdnIsBatchRqd") = "N"
         form("txtPhysicalStock") = CStr(before + 1)
         form("txtParamQty") = "5"
         page.Click("btnSave", form)
