@@ -18,7 +18,7 @@ Public Class PharmacyStore_PharmacyStoreAjaxRequest
     End Property
 
     Public Sub ProcessRequest(ByVal context As HttpContext) Implements IHttpHandler.ProcessRequest
-        Dim word As String = Convert.ToString(context.Request.QueryString("Word"))
+        Dim word As String = If(context.Request.QueryString("Word"), "")
         Dim dt As DataTable
         Select Case context.Request.QueryString("ReqType")
             Case "PS_GetItems"

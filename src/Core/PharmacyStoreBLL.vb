@@ -29,8 +29,9 @@ Namespace Cylaza.Mediware.CAS.Core
             Return GetTable("SELECT ST_CODE, STC_NAME, PSN_GRNQTYDECIMAL FROM STORE WHERE ST_CODE = @p0", storeCode)
         End Function
 
+        ''' <summary>The store's parameters, its GRN quantity decimals among them.</summary>
         Public Function GetGRNbasedParameters(ByVal storeCode As String) As DataTable
-            Return GetTable("SELECT PSN_GRNQTYDECIMAL FROM STORE WHERE ST_CODE = @p0", storeCode)
+            Return GetStoreParams(storeCode)
         End Function
 
         ''' <summary>Items of the store whose description holds the word, with their batch flag.</summary>
@@ -124,10 +125,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' <summary>Marks the adjustment cancelled and undoes its stock change in one transaction; False when it is missing or already cancelled.</summary>
         Public Function CancelStockAdjustment(ByVal code As String, ByVal storeCode As String) As Boolean
             Using con As SqliteConnection = OpenConnection(), tran As SqliteTransaction = con.BeginTransaction()
-                Dim dt As New DataTable
-                Using adapter As New SqliteDataAdapter(NewCommand(con, tran, "SELECT IT_CODE, ITC_TYPE, ITN_QTY, ITC_DOCNO, ITC_DOCTYPE, ITC_SLNO FROM STOCK_ADJUSTMENT WHERE ST_SLNO = @p0 AND ST_CODE = @p1 AND STC_CANCEL = 'N'", code, storeCode))
-                    adapter.Fill(dt)
-                End Using
+                Dim dt As DataTable = Fill(NewCommand(con, tran, "SELECT IT_CODE, ITC_TYPE, ITN_QTY, ITC_DOCNO, ITC_DOCTYPE, ITC_SLNO FROM STOCK_ADJUSTMENT WHERE ST_SLNO = @p0 AND ST_CODE = @p1 AND STC_CANCEL = 'N'", code, storeCode))
                 If dt.Rows.Count = 0 Then
                     Return False
                 End If
@@ -146,8 +144,14 @@ Namespace Cylaza.Mediware.CAS.Core
         End Function
 
         Private Function GetTable(ByVal sql As String, ParamArray values() As Object) As DataTable
+            Using con As SqliteConnection = OpenConnection()
+                Return Fill(NewCommand(con, Nothing, sql, values))
+            End Using
+        End Function
+
+        Private Shared Function Fill(ByVal cmd As SqliteCommand) As DataTable
             Dim dt As New DataTable
-            Using con As SqliteConnection = OpenConnection(), adapter As New SqliteDataAdapter(NewCommand(con, Nothing, sql, values))
+            Using adapter As New SqliteDataAdapter(cmd)
                 adapter.Fill(dt)
             End Using
             Return dt
