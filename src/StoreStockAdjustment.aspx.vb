@@ -385,7 +385,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                     _genFun.RunScript(Me, "ShowError('Warning','Please Enter the Quantity')", False)
                     txtQty.Focus()
                     Exit Sub
-                ElseIf CDbl(txtQty.Value) = 0 Or txtQty.Value = "" Then
+                ElseIf CDbl(txtQty.Value) <= 0 Or txtQty.Value = "" Then
                     _genFun.RunScript(Me, "ShowError('Warning','Qty Must be Greater Than zero')", False)
                     Exit Sub
                 ElseIf cmbAdjType.Value = "S" Then
@@ -399,7 +399,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                 If txtPhysicalStock.Value.Trim().Length <= 0 Then
                     _genFun.RunScript(Me, "ShowError('Warning','Please Enter the Physical Stock')", False)
                     Exit Sub
-                ElseIf CDbl(txtPhysicalStock.Value) = 0 Or txtPhysicalStock.Value = "" Then
+                ElseIf CDbl(txtPhysicalStock.Value) <= 0 Or txtPhysicalStock.Value = "" Then
                     _genFun.RunScript(Me, "ShowError('Warning','Qty Must be Greater Than zero')", False)
                     Exit Sub
                 ElseIf txtPhysicalStock.Value = "" Then
@@ -605,6 +605,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
         Catch ex As Exception
             Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','There is an Error')", False)
         End Try
 
     End Sub
@@ -767,6 +768,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                 CountNo = 0
                 prate = 0
                 itemType = ""
+                sBuild.AppendLine("<tbody>")
                 For Each dr In _dtsearch.Rows
                     If (Not IsDBNull(dr("ITD_EXPDATE"))) Then
                         If (CDate(dr("ITD_EXPDATE")) < DateTime.Now.Date) Then
@@ -788,7 +790,6 @@ Partial Class PharmacyStore_StoreStockAdjustment
                     End If
 
                     CountNo = CountNo + 1
-                    sBuild.AppendLine("<tbody>")
                     If (isBatchRqd = "N") Then
                         sBuild.AppendLine("<tr title='select' style='cursor:pointer;' class='trclass' tabindex='" & CountNo & "' onclick='SetBatchItems(this)' data-from='nilstk' data-taxper='" & HtmlEnc(dr("TXN_PURPER")) & "' data-rate='" & prate & "' batchNo='" & HtmlEnc(dr("ITC_BATCHNO")) & "' isBatchRqd='" & HtmlEnc(isBatchRqd) & "'expDate='" & HtmlEnc(_genFun.GetDateString(dr("ITD_EXPDATE"), "dd/MM/yyyy")) & "' data-sucode='" & HtmlEnc(dr("SU_CODE")) & "' data-qty='" & HtmlEnc(dr("ITN_QTY")) & "' data-doctype='" & HtmlEnc(dr("ITC_DOCTYPE")) & "'data-itemType='" & itemType & "' data-docno='" & HtmlEnc(dr("ITC_DOCNO")) & "' data-docdate='" & HtmlEnc(If(Not IsDBNull(dr("ITD_DOCDT")), New GenFunction().GetDateString(dr("ITD_DOCDT"), "dd/MM/yyyy"), "")) & "' data-itcslno='" & HtmlEnc(dr("ITC_SLNO")) & "' data-prate='" & HtmlEnc(dr("ITN_PRATE")) & "' data-purtype='" & HtmlEnc(dr("ITC_PURTYPE")) & "' data-mrptype='" & HtmlEnc(dr("ITC_MRPTYPE")) & "' data-mrp='" & HtmlEnc(dr("ITN_MRP")) & "' data-itnstrip='" & HtmlEnc(dr("ITN_STRIP")) & "' data-itnbox='" & HtmlEnc(dr("ITN_PACK")) & "' data-qtyinbx='" & HtmlEnc(dr("QtyInBox")) & "' data-origmrp='" & HtmlEnc(dr("ITN_ORIGINALMRP")) & "' data-txcode='" & HtmlEnc(dr("TX_CODE")) & "'  data-taxdesc='" & HtmlEnc(dr("TXC_DESC")) & "' data-salper='" & HtmlEnc(dr("TXN_SALPER")) & "' data-supplier='" & HtmlEnc(dr("SUC_NAME")) & "' ><td style='display:none;'>" & HtmlEnc(dr("ITC_BATCHNO")) & "</td><td style='display:none;'>" & HtmlEnc(If(Not IsDBNull(dr("ITD_EXPDATE")), New GenFunction().GetDateString(dr("ITD_EXPDATE"), "dd/MM/yyyy"), "")) & "</td><td style='display:none;'>" & HtmlEnc(dr("ITN_QTY")) & "</td><td style='display:none;'>" & HtmlEnc(FormatNumber(dr("ITN_MRP"), 3)) & "</td><td style='display:none;'>" & HtmlEnc(dr("SUC_NAME")) & "</td>")
                     ElseIf (isBatchRqd = "Y") Then
@@ -830,9 +831,9 @@ Partial Class PharmacyStore_StoreStockAdjustment
                     sBuild.AppendLine("<td style='text-align:right;' class='setfont'>")
                     sBuild.AppendLine(If(Not IsDBNull(dr("ITN_MRP")), FormatNumber(CDbl(dr("ITN_MRP")), InveDecimal, , , True), ""))
                     sBuild.AppendLine("</td>")
+                    sBuild.AppendLine("</tr>")
                 Next
                 sBuild.AppendLine("</tbody>")
-                sBuild.AppendLine("</tr>")
                 sBuild.AppendLine("</table>")
                 divNilStock.InnerHtml = sBuild.ToString
             Else

@@ -87,7 +87,7 @@ Public Class PageClient
     ''' <summary>The rows of the batch list, each tag's attributes.</summary>
     Public Function BatchRows() As List(Of Dictionary(Of String, String))
         Dim rows As New List(Of Dictionary(Of String, String))
-        For Each row As Match In Regex.Matches(Html, "<tr title='select'[^>]*>(.*?)(?=<tbody>|</tbody>)", RegexOptions.Singleline)
+        For Each row As Match In Regex.Matches(Html, "<tr title='select'[^>]*>(.*?)(?=</tr>)", RegexOptions.Singleline)
             Dim attributes As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             For Each pair As Match In Regex.Matches(row.Value.Substring(0, row.Value.IndexOf(">")), "([\w-]+)='([^']*)'")
                 attributes(pair.Groups(1).Value) = WebUtility.HtmlDecode(pair.Groups(2).Value)
