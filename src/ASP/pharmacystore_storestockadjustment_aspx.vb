@@ -116,9 +116,8 @@ Namespace ASP
             ' This head does not render its children in plain order. The render method set below
             ' interleaves them with fixed markup.
             Dim head As New HtmlHead("head")
-            Dim headTitle As HtmlTitle = __BuildControl__control3()
             Dim parser As IParserAccessor = head
-            parser.AddParsedSubObject(headTitle)
+            parser.AddParsedSubObject(__BuildControl__control3())
             parser.AddParsedSubObject(__BuildControl__control4())
             parser.AddParsedSubObject(__BuildControl__control5())
             parser.AddParsedSubObject(__BuildControl__control6())
@@ -781,10 +780,9 @@ Namespace ASP
             cmbAdjType = selectBox
             selectBox.ID = "cmbAdjType"
             CType(selectBox, IAttributeAccessor).SetAttribute("style", "width:99%;")
-            Dim excessItem As ListItem = __BuildControl__control16()
             Dim parser As IParserAccessor = selectBox
             ' Excess ("E") is added first, so it is the selected option on a fresh page.
-            parser.AddParsedSubObject(excessItem)
+            parser.AddParsedSubObject(__BuildControl__control16())
             parser.AddParsedSubObject(__BuildControl__control17())
             Return selectBox
         End Function
@@ -1438,9 +1436,8 @@ Namespace ASP
             ' One row's markup is split across these pieces. The first literal opens the <tr> and
             ' the first cell, later literals close and open cells, and the last literal closes the
             ' row. Adding or removing a piece must keep the tags balanced.
-            Dim indexLiteral As DataBoundLiteralControl = __BuildControl__control33()
             Dim parser As IParserAccessor = __ctrl
-            parser.AddParsedSubObject(indexLiteral)
+            parser.AddParsedSubObject(__BuildControl__control33())
             ' These hidden inputs have the same id in every row. The repeater item is a naming
             ' container, so the rendered ids differ per row and each row must be found relative to
             ' itself.
@@ -1565,9 +1562,8 @@ Namespace ASP
         Private Function __BuildControl__control47() As HtmlTableCell
             Dim cell As New HtmlTableCell("td")
             CType(cell, IAttributeAccessor).SetAttribute("style", "text-align:left; padding-left:2%;")
-            Dim indexLiteral As DataBoundLiteralControl = __BuildControl__control48()
             Dim parser As IParserAccessor = cell
-            parser.AddParsedSubObject(indexLiteral)
+            parser.AddParsedSubObject(__BuildControl__control48())
             Return cell
         End Function
 
@@ -1590,9 +1586,8 @@ Namespace ASP
         Private Function __BuildControl__control50() As HtmlGenericControl
             Dim batchLabel As New HtmlGenericControl("label")
             batchLabel.ID = "lblbatchNo"
-            Dim batchLiteral As DataBoundLiteralControl = __BuildControl__control51()
             Dim parser As IParserAccessor = batchLabel
-            parser.AddParsedSubObject(batchLiteral)
+            parser.AddParsedSubObject(__BuildControl__control51())
             Return batchLabel
         End Function
 
@@ -1834,9 +1829,8 @@ Namespace ASP
         Private Function __BuildControl__control65() As HtmlGenericControl
             Dim expiryLabel As New HtmlGenericControl("label")
             expiryLabel.ID = "lblExpDate"
-            Dim expiryLiteral As DataBoundLiteralControl = __BuildControl__control66()
             Dim parser As IParserAccessor = expiryLabel
-            parser.AddParsedSubObject(expiryLiteral)
+            parser.AddParsedSubObject(__BuildControl__control66())
             Return expiryLabel
         End Function
 
@@ -1889,9 +1883,8 @@ Namespace ASP
         Private Function __BuildControl__control69() As HtmlGenericControl
             Dim qtyLabel As New HtmlGenericControl("label")
             qtyLabel.ID = "Label1"
-            Dim qtyLiteral As DataBoundLiteralControl = __BuildControl__control70()
             Dim parser As IParserAccessor = qtyLabel
-            parser.AddParsedSubObject(qtyLiteral)
+            parser.AddParsedSubObject(__BuildControl__control70())
             Return qtyLabel
         End Function
 
@@ -1934,9 +1927,8 @@ Namespace ASP
         Private Function __BuildControl__control72() As HtmlGenericControl
             Dim rateLabel As New HtmlGenericControl("label")
             rateLabel.ID = "lblPurRate"
-            Dim rateLiteral As DataBoundLiteralControl = __BuildControl__control73()
             Dim parser As IParserAccessor = rateLabel
-            parser.AddParsedSubObject(rateLiteral)
+            parser.AddParsedSubObject(__BuildControl__control73())
             Return rateLabel
         End Function
 
@@ -2006,9 +1998,8 @@ Namespace ASP
         Private Function __BuildControl__control76() As HtmlGenericControl
             Dim mrpLabel As New HtmlGenericControl("label")
             mrpLabel.ID = "lblMrpRate"
-            Dim mrpLiteral As DataBoundLiteralControl = __BuildControl__control77()
             Dim parser As IParserAccessor = mrpLabel
-            parser.AddParsedSubObject(mrpLiteral)
+            parser.AddParsedSubObject(__BuildControl__control77())
             Return mrpLabel
         End Function
 
