@@ -1328,8 +1328,8 @@ Namespace ASP
             ' pattern never depends on culture. DBNull turns into an empty string, which CDate
             ' cannot parse, so every history row needs a date.
             Dim stockDate As Date = CDate(container.DataItem("STD_DATE").ToString())
-            literal.SetDataBoundString(0, Convert.ToString(stockDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), CultureInfo.CurrentCulture))
-            literal.SetDataBoundString(1, HttpUtility.HtmlEncode(Convert.ToString(container.DataItem("ITC_DESC").ToString().Trim(), CultureInfo.CurrentCulture)))
+            literal.SetDataBoundString(0, stockDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture))
+            literal.SetDataBoundString(1, HttpUtility.HtmlEncode(container.DataItem("ITC_DESC").ToString().Trim()))
             ' Only the exact value "Y" counts as batch-required. Any other value blanks the batch
             ' cell.
             Dim batchRequired As Boolean = container.DataItem("MCC_BATCHRQD") = "Y"
@@ -1338,7 +1338,7 @@ Namespace ASP
             literal.SetDataBoundString(2, HttpUtility.HtmlEncode(Convert.ToString(IIf(batchRequired, container.DataItem("ITC_BATCHNO"), ""), CultureInfo.CurrentCulture)))
             ' Only "E" maps to Excess, and any other ITC_TYPE value shows as Short. These are the
             ' same two codes cmbAdjType offers.
-            literal.SetDataBoundString(3, Convert.ToString(If(container.DataItem("ITC_TYPE") = "E", "Excess", "Short"), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(3, If(container.DataItem("ITC_TYPE") = "E", "Excess", "Short"))
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1379,7 +1379,7 @@ Namespace ASP
             Else
                 rate = ""
             End If
-            rateLabel.Text = Convert.ToString(rate, CultureInfo.CurrentCulture)
+            rateLabel.Text = rate
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1822,7 +1822,7 @@ Namespace ASP
             Dim container As RepeaterItem = CType(literal.BindingContainer, RepeaterItem)
             Dim gen As New Global.GenFunction()
             ' CDate fails on DBNull, so every nil-stock row needs an expiry date.
-            literal.SetDataBoundString(0, Convert.ToString(gen.GetDateString(CDate(container.DataItem("ITD_EXPDATE")), "dd/MM/yyyy"), CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, gen.GetDateString(CDate(container.DataItem("ITD_EXPDATE")), "dd/MM/yyyy"))
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1876,7 +1876,7 @@ Namespace ASP
             Else
                 qty = ""
             End If
-            literal.SetDataBoundString(0, Convert.ToString(qty, CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, qty)
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1920,7 +1920,7 @@ Namespace ASP
             Else
                 rate = ""
             End If
-            literal.SetDataBoundString(0, Convert.ToString(rate, CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, rate)
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1954,7 +1954,7 @@ Namespace ASP
             Else
                 rate = ""
             End If
-            input.Value = Convert.ToString(rate, CultureInfo.CurrentCulture)
+            input.Value = rate
         End Sub
 
         <DebuggerNonUserCode()>
@@ -1991,7 +1991,7 @@ Namespace ASP
             Else
                 mrp = ""
             End If
-            literal.SetDataBoundString(0, Convert.ToString(mrp, CultureInfo.CurrentCulture))
+            literal.SetDataBoundString(0, mrp)
         End Sub
 
         <DebuggerNonUserCode()>
@@ -2023,7 +2023,7 @@ Namespace ASP
             Else
                 mrp = ""
             End If
-            input.Value = Convert.ToString(mrp, CultureInfo.CurrentCulture)
+            input.Value = mrp
         End Sub
 
         <DebuggerNonUserCode()>
@@ -2204,7 +2204,7 @@ Namespace ASP
             ' content, not earlier in the page tree build.
             panel.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control11))
             panel.ID = "UpdatePanel1"
-            TryCast(CObj(panel), IAttributeAccessor)?.SetAttribute("style", "width:100%;height:100%;")
+            TryCast(panel, IAttributeAccessor)?.SetAttribute("style", "width:100%;height:100%;")
             __BuildControl__control80(panel.Triggers)
             Return panel
         End Function
