@@ -103,7 +103,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                             If _strDtlDelResult = True Then
                                 _genFun.RunScript(Me, "ShowError('Info','Cancelled Successfully')", False)
                                 ClearAll()
-                                FillPurchaseClaimHistory()
+                                FillStockAdjustmentHistory()
                                 EnableControls()
                                 txtItemDesc.Value = String.Empty
                                 txtSupplier.Value = String.Empty
@@ -126,7 +126,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                             If _strDtlDelResult = True Then
                                 _genFun.RunScript(Me, "ShowError('Info','Cancelled Successfully')", False)
                                 ClearAll()
-                                FillPurchaseClaimHistory()
+                                FillStockAdjustmentHistory()
                                 EnableControls()
                                 txtItemDesc.Value = String.Empty
                                 txtSupplier.Value = String.Empty
@@ -151,7 +151,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
-    Sub FillPurchaseClaimHistory()
+    Sub FillStockAdjustmentHistory()
         Dim dtfdate As String = txtFrmDate.Value
         Dim dttdate As String = txtToDate.Value
         Dim dt As DataTable = New DataTable
@@ -177,7 +177,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
     End Sub
     Protected Sub btnSearchHistory_Click(sender As Object, e As EventArgs) Handles btnSearchHistory.ServerClick
         Try
-            FillPurchaseClaimHistory()
+            FillStockAdjustmentHistory()
         Catch ex As Exception
             Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
@@ -594,7 +594,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
                     txtSupplier.Value = String.Empty
                     txtTax.Value = String.Empty
                     txtStatus.InnerHtml = ""
-                    FillPurchaseClaimHistory()
+                    FillStockAdjustmentHistory()
                     DisabledValues()
                     cmbAdjType.Value = "E"
                 Else
