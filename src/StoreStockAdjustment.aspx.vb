@@ -152,8 +152,6 @@ Partial Class PharmacyStore_StoreStockAdjustment
         End Try
     End Sub
     Sub FillStockAdjustmentHistory()
-        Dim dtfdate As String = txtFrmDate.Value
-        Dim dttdate As String = txtToDate.Value
         Dim dt As DataTable = New DataTable
 
         If hidItemCode.Value <> "" And txtItemDesc.Value <> "" Then
@@ -323,7 +321,6 @@ Partial Class PharmacyStore_StoreStockAdjustment
     End Sub
 
     Protected Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        Dim _arrStockAdjustment As New List(Of StoreStockAdjustmentDto)
         Dim _dtCheckMinMaxRate As New DataTable()
 
         Try
@@ -543,17 +540,17 @@ Partial Class PharmacyStore_StoreStockAdjustment
                     If Not IsDBNull(PackStrip.Rows(0)("itn_pack")) Then
                         _StoreDtoList.Pack = CDbl(PackStrip.Rows(0)("itn_pack"))
                     Else
-                        _StoreDtoList.Pack = Convert.ToDouble(1)
+                        _StoreDtoList.Pack = 1
                     End If
 
                     If Not IsDBNull(PackStrip.Rows(0)("itn_strip")) Then
                         _StoreDtoList.Strip = CDbl(PackStrip.Rows(0)("itn_strip"))
                     Else
-                        _StoreDtoList.Strip = Convert.ToDouble(1)
+                        _StoreDtoList.Strip = 1
                     End If
                 Else
                     _StoreDtoList.Pack = 1
-                    _StoreDtoList.Strip = Convert.ToDouble(1)
+                    _StoreDtoList.Strip = 1
                 End If
                 If txtPhysicalStock.Value <> "" Then
                     _StoreDtoList.PhysicalStock = CDbl(txtPhysicalStock.Value.Trim())
@@ -702,8 +699,7 @@ Partial Class PharmacyStore_StoreStockAdjustment
 
     Public Function ConvertInteger(ByVal x As Decimal) As Integer
         'Rounds defaults to .5 -> 0; 1.5 -> 2
-        Dim y As Integer = Convert.ToInt32(x)
-        Return y
+        Return Convert.ToInt32(x)
     End Function
     Public Sub GetGRNbasedParameters()
         Dim _dtStoreParams As DataTable = New DataTable
@@ -720,14 +716,12 @@ Partial Class PharmacyStore_StoreStockAdjustment
         Try
 
             _genFun.RunScript(Me, "ShowBatchHistory();", True)
-            Dim ItemCode, storecounter, isBatchRqd, itemType As String
+            Dim isBatchRqd, itemType As String
             Dim prate As Double
             Dim CountNo As Integer
             Dim _dtsearch As DataTable
             Dim dr As DataRow
 
-            ItemCode = hidItemCode.Value
-            storecounter = Session("StoreCounter").ToString().Trim()
             isBatchRqd = New PharmacyStoreBLL().GetIsBatchRequired(hidItemCode.Value)
             _dtsearch = New PharmacyStoreBLL().GetBatchHistory(Session("StoreCounter").ToString().Trim(), hidItemCode.Value)
             If _dtsearch.Rows.Count > 0 Then
