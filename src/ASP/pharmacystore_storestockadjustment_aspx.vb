@@ -2204,7 +2204,9 @@ Namespace ASP
             ' content, not earlier in the page tree build.
             panel.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control11))
             panel.ID = "UpdatePanel1"
-            TryCast(panel, IAttributeAccessor)?.SetAttribute("style", "width:100%;height:100%;")
+            ' Mono's UpdatePanel lacks IAttributeAccessor: cast through Object, as a cast straight from
+            ' UpdatePanel stops Mono's host.
+            TryCast(CObj(panel), IAttributeAccessor)?.SetAttribute("style", "width:100%;height:100%;")
             __BuildControl__control80(panel.Triggers)
             Return panel
         End Function
